@@ -164,7 +164,7 @@ Partial Class FormMapa
         'ComboBusqueda4
         '
         Me.ComboBusqueda4.Font = New System.Drawing.Font("Arial Narrow", 8.0!)
-        Me.ComboBusqueda4.Location = New System.Drawing.Point(59, 52)
+        Me.ComboBusqueda4.Location = New System.Drawing.Point(59, 303)
         Me.ComboBusqueda4.Name = "ComboBusqueda4"
         Me.ComboBusqueda4.Size = New System.Drawing.Size(283, 22)
         Me.ComboBusqueda4.TabIndex = 46
@@ -176,7 +176,7 @@ Partial Class FormMapa
         Me.PanelPictureLeyenda.Controls.Add(Me.PictureLeyenda)
         Me.PanelPictureLeyenda.Location = New System.Drawing.Point(4, 27)
         Me.PanelPictureLeyenda.Name = "PanelPictureLeyenda"
-        Me.PanelPictureLeyenda.Size = New System.Drawing.Size(563, 418)
+        Me.PanelPictureLeyenda.Size = New System.Drawing.Size(365, 418)
         Me.PanelPictureLeyenda.TabIndex = 45
         '
         'PictureLeyenda
@@ -266,10 +266,6 @@ Partial Class FormMapa
         '
         'GroupBox3
         '
-        Me.GroupBox3.Controls.Add(Me.Label3)
-        Me.GroupBox3.Controls.Add(Me.ComboBusqueda3)
-        Me.GroupBox3.Controls.Add(Me.Label12)
-        Me.GroupBox3.Controls.Add(Me.ComboBusqueda2)
         Me.GroupBox3.Controls.Add(Me.Label13)
         Me.GroupBox3.Controls.Add(Me.Label151)
         Me.GroupBox3.Controls.Add(Me.TextInfo5)
@@ -283,9 +279,9 @@ Partial Class FormMapa
         Me.GroupBox3.Controls.Add(Me.LabelInfo2)
         Me.GroupBox3.Controls.Add(Me.LabelInfo1)
         Me.GroupBox3.Font = New System.Drawing.Font("Arial Narrow", 7.0!)
-        Me.GroupBox3.Location = New System.Drawing.Point(10, 6)
+        Me.GroupBox3.Location = New System.Drawing.Point(10, 310)
         Me.GroupBox3.Name = "GroupBox3"
-        Me.GroupBox3.Size = New System.Drawing.Size(338, 129)
+        Me.GroupBox3.Size = New System.Drawing.Size(338, 134)
         Me.GroupBox3.TabIndex = 54
         Me.GroupBox3.TabStop = False
         Me.GroupBox3.Text = "Información"
@@ -293,7 +289,7 @@ Partial Class FormMapa
         'Label3
         '
         Me.Label3.Font = New System.Drawing.Font("Arial Narrow", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.Label3.Location = New System.Drawing.Point(12, 28)
+        Me.Label3.Location = New System.Drawing.Point(12, 275)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(40, 22)
         Me.Label3.TabIndex = 57
@@ -302,7 +298,8 @@ Partial Class FormMapa
         'ComboBusqueda3
         '
         Me.ComboBusqueda3.Font = New System.Drawing.Font("Arial Narrow", 8.0!)
-        Me.ComboBusqueda3.Location = New System.Drawing.Point(49, 28)
+        Me.ComboBusqueda3.Location = New System.Drawing.Point(49, 275)
+        Me.ComboBusqueda3.Items.AddRange(New Object() {"", "Poblaciones", "Patrimonio", "Rutas", "Carreteras", "Ríos", "Suelo"})
         Me.ComboBusqueda3.Name = "ComboBusqueda3"
         Me.ComboBusqueda3.Size = New System.Drawing.Size(283, 22)
         Me.ComboBusqueda3.TabIndex = 56
@@ -310,7 +307,7 @@ Partial Class FormMapa
         'Label12
         '
         Me.Label12.Font = New System.Drawing.Font("Arial Narrow", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.Label12.Location = New System.Drawing.Point(12, 52)
+        Me.Label12.Location = New System.Drawing.Point(12, 245)
         Me.Label12.Name = "Label12"
         Me.Label12.Size = New System.Drawing.Size(41, 22)
         Me.Label12.TabIndex = 55
@@ -319,21 +316,21 @@ Partial Class FormMapa
         'ComboBusqueda2
         '
         Me.ComboBusqueda2.Font = New System.Drawing.Font("Arial Narrow", 8.0!)
-        Me.ComboBusqueda2.Location = New System.Drawing.Point(51, 52)
+        Me.ComboBusqueda2.Location = New System.Drawing.Point(51, 245)
         Me.ComboBusqueda2.Name = "ComboBusqueda2"
         Me.ComboBusqueda2.Size = New System.Drawing.Size(283, 22)
         Me.ComboBusqueda2.TabIndex = 54
         '
         'Label13
         '
-        Me.Label13.Location = New System.Drawing.Point(8, 76)
+        Me.Label13.Location = New System.Drawing.Point(8, 124)
         Me.Label13.Name = "Label13"
         Me.Label13.Size = New System.Drawing.Size(32, 18)
         Me.Label13.TabIndex = 48
         '
         'Label151
         '
-        Me.Label151.Location = New System.Drawing.Point(8, 60)
+        Me.Label151.Location = New System.Drawing.Point(40, 124)
         Me.Label151.Name = "Label151"
         Me.Label151.Size = New System.Drawing.Size(32, 16)
         Me.Label151.TabIndex = 47
@@ -341,96 +338,96 @@ Partial Class FormMapa
         'TextInfo5
         '
         Me.TextInfo5.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextInfo5.Location = New System.Drawing.Point(52, 80)
+        Me.TextInfo5.Location = New System.Drawing.Point(80, 102)
         Me.TextInfo5.MaxLength = 256
         Me.TextInfo5.Multiline = True
         Me.TextInfo5.Name = "TextInfo5"
         Me.TextInfo5.ReadOnly = True
-        Me.TextInfo5.Size = New System.Drawing.Size(275, 40)
+        Me.TextInfo5.Size = New System.Drawing.Size(250, 20)
         Me.TextInfo5.TabIndex = 28
         '
         'TextInfo4
         '
         Me.TextInfo4.BackColor = System.Drawing.Color.White
         Me.TextInfo4.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextInfo4.Location = New System.Drawing.Point(529, 24)
+        Me.TextInfo4.Location = New System.Drawing.Point(80, 80)
         Me.TextInfo4.MaxLength = 256
         Me.TextInfo4.Multiline = True
         Me.TextInfo4.Name = "TextInfo4"
         Me.TextInfo4.ReadOnly = True
-        Me.TextInfo4.Size = New System.Drawing.Size(70, 37)
+        Me.TextInfo4.Size = New System.Drawing.Size(250, 20)
         Me.TextInfo4.TabIndex = 27
         '
         'TextInfo3
         '
         Me.TextInfo3.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextInfo3.Location = New System.Drawing.Point(374, 131)
+        Me.TextInfo3.Location = New System.Drawing.Point(80, 58)
         Me.TextInfo3.MaxLength = 256
         Me.TextInfo3.Multiline = True
         Me.TextInfo3.Name = "TextInfo3"
         Me.TextInfo3.ReadOnly = True
-        Me.TextInfo3.Size = New System.Drawing.Size(225, 70)
+        Me.TextInfo3.Size = New System.Drawing.Size(250, 20)
         Me.TextInfo3.TabIndex = 26
         '
         'TextInfo2
         '
         Me.TextInfo2.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextInfo2.Location = New System.Drawing.Point(37, 216)
+        Me.TextInfo2.Location = New System.Drawing.Point(80, 36)
         Me.TextInfo2.MaxLength = 256
         Me.TextInfo2.Multiline = True
         Me.TextInfo2.Name = "TextInfo2"
         Me.TextInfo2.ReadOnly = True
-        Me.TextInfo2.Size = New System.Drawing.Size(280, 70)
+        Me.TextInfo2.Size = New System.Drawing.Size(250, 20)
         Me.TextInfo2.TabIndex = 25
         '
         'TextInfo1
         '
         Me.TextInfo1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TextInfo1.Location = New System.Drawing.Point(-115, 117)
+        Me.TextInfo1.Location = New System.Drawing.Point(80, 14)
         Me.TextInfo1.MaxLength = 256
         Me.TextInfo1.Multiline = True
         Me.TextInfo1.Name = "TextInfo1"
         Me.TextInfo1.ReadOnly = True
-        Me.TextInfo1.Size = New System.Drawing.Size(430, 70)
+        Me.TextInfo1.Size = New System.Drawing.Size(250, 20)
         Me.TextInfo1.TabIndex = 24
         '
         'LabelInfo5
         '
-        Me.LabelInfo5.Location = New System.Drawing.Point(8, 84)
+        Me.LabelInfo5.Location = New System.Drawing.Point(6, 102)
         Me.LabelInfo5.Name = "LabelInfo5"
-        Me.LabelInfo5.Size = New System.Drawing.Size(40, 56)
+        Me.LabelInfo5.Size = New System.Drawing.Size(72, 20)
         Me.LabelInfo5.TabIndex = 4
         Me.LabelInfo5.Text = "Adiciona"
         '
         'LabelInfo4
         '
-        Me.LabelInfo4.Location = New System.Drawing.Point(456, 100)
+        Me.LabelInfo4.Location = New System.Drawing.Point(6, 80)
         Me.LabelInfo4.Name = "LabelInfo4"
-        Me.LabelInfo4.Size = New System.Drawing.Size(48, 16)
+        Me.LabelInfo4.Size = New System.Drawing.Size(72, 20)
         Me.LabelInfo4.TabIndex = 3
         Me.LabelInfo4.Text = "Adiciona"
         '
         'LabelInfo3
         '
-        Me.LabelInfo3.Location = New System.Drawing.Point(323, 95)
+        Me.LabelInfo3.Location = New System.Drawing.Point(6, 58)
         Me.LabelInfo3.Name = "LabelInfo3"
-        Me.LabelInfo3.Size = New System.Drawing.Size(50, 25)
+        Me.LabelInfo3.Size = New System.Drawing.Size(72, 20)
         Me.LabelInfo3.TabIndex = 2
         Me.LabelInfo3.Text = "Adiciona"
         '
         'LabelInfo2
         '
-        Me.LabelInfo2.Location = New System.Drawing.Point(8, 190)
+        Me.LabelInfo2.Location = New System.Drawing.Point(6, 36)
         Me.LabelInfo2.Name = "LabelInfo2"
-        Me.LabelInfo2.Size = New System.Drawing.Size(40, 24)
+        Me.LabelInfo2.Size = New System.Drawing.Size(72, 20)
         Me.LabelInfo2.TabIndex = 1
         Me.LabelInfo2.Text = "Adiciona"
         '
         'LabelInfo1
         '
-        Me.LabelInfo1.Location = New System.Drawing.Point(-127, 91)
+        Me.LabelInfo1.Location = New System.Drawing.Point(6, 14)
         Me.LabelInfo1.Name = "LabelInfo1"
-        Me.LabelInfo1.Size = New System.Drawing.Size(40, 32)
+        Me.LabelInfo1.Size = New System.Drawing.Size(72, 20)
         Me.LabelInfo1.TabIndex = 0
         Me.LabelInfo1.Text = "Adiciona"
         '
@@ -440,9 +437,9 @@ Partial Class FormMapa
         Me.GroupBox2.Controls.Add(Me.ListaInfo)
         Me.GroupBox2.Font = New System.Drawing.Font("Impact", 12.0!)
         Me.GroupBox2.ForeColor = System.Drawing.Color.RoyalBlue
-        Me.GroupBox2.Location = New System.Drawing.Point(11, 2)
+        Me.GroupBox2.Location = New System.Drawing.Point(5, 2)
         Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(365, 40)
+        Me.GroupBox2.Size = New System.Drawing.Size(365, 305)
         Me.GroupBox2.TabIndex = 53
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Filtro de información"
@@ -454,7 +451,7 @@ Partial Class FormMapa
         Me.GroupBox1.Controls.Add(Me.Label1)
         Me.GroupBox1.Font = New System.Drawing.Font("Arial Narrow", 9.0!)
         Me.GroupBox1.ForeColor = System.Drawing.Color.Navy
-        Me.GroupBox1.Location = New System.Drawing.Point(633, 9)
+        Me.GroupBox1.Location = New System.Drawing.Point(0, 108)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(364, 194)
         Me.GroupBox1.TabIndex = 50
@@ -465,10 +462,12 @@ Partial Class FormMapa
         '
         'tbArea
         '
+        Me.tbArea.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.tbArea.ToolTipText = "Medir área"
         '
         'tbLongitud
         '
+        Me.tbLongitud.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.tbLongitud.ToolTipText = "Medir longitud"
         '
         'tbInfo
@@ -480,7 +479,7 @@ Partial Class FormMapa
         Me.TextCoord.BackColor = System.Drawing.Color.Navy
         Me.TextCoord.Font = New System.Drawing.Font("Arial Narrow", 9.0!)
         Me.TextCoord.ForeColor = System.Drawing.Color.White
-        Me.TextCoord.Location = New System.Drawing.Point(751, -1)
+        Me.TextCoord.Location = New System.Drawing.Point(5, 86)
         Me.TextCoord.Name = "TextCoord"
         Me.TextCoord.Size = New System.Drawing.Size(240, 23)
         Me.TextCoord.TabIndex = 41
@@ -510,11 +509,13 @@ Partial Class FormMapa
         'tbZoom
         '
         Me.tbZoom.ImageIndex = 1
+        Me.tbZoom.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.tbZoom.ToolTipText = "Zoom"
         '
         'tbPan
         '
         Me.tbPan.ImageIndex = 5
+        Me.tbPan.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.tbPan.ToolTipText = "Desplazar mapa"
         '
         'ListaInfo
@@ -522,9 +523,9 @@ Partial Class FormMapa
         Me.ListaInfo.BackColor = System.Drawing.SystemColors.ControlLight
         Me.ListaInfo.Font = New System.Drawing.Font("Arial Narrow", 7.0!, System.Drawing.FontStyle.Bold)
         Me.ListaInfo.Items.AddRange(New Object() {"Patrimonio", "Poblaciones", "Rutas", "Carreteras", "Ríos", "Suelo"})
-        Me.ListaInfo.Location = New System.Drawing.Point(26, 13)
+        Me.ListaInfo.Location = New System.Drawing.Point(26, 20)
         Me.ListaInfo.Name = "ListaInfo"
-        Me.ListaInfo.Size = New System.Drawing.Size(317, 17)
+        Me.ListaInfo.Size = New System.Drawing.Size(317, 82)
         Me.ListaInfo.TabIndex = 49
         '
         'ButtonBusqueda
@@ -571,7 +572,7 @@ Partial Class FormMapa
         Me.BotonPagina.Font = New System.Drawing.Font("Arial Narrow", 8.0!)
         Me.BotonPagina.Image = CType(resources.GetObject("BotonPagina.Image"), System.Drawing.Image)
         Me.BotonPagina.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.BotonPagina.Location = New System.Drawing.Point(11, 39)
+        Me.BotonPagina.Location = New System.Drawing.Point(191, 35)
         Me.BotonPagina.Name = "BotonPagina"
         Me.BotonPagina.Size = New System.Drawing.Size(145, 22)
         Me.BotonPagina.TabIndex = 28
@@ -582,7 +583,7 @@ Partial Class FormMapa
         '
         Me.BotonCentrarMapa.BackColor = System.Drawing.SystemColors.Control
         Me.BotonCentrarMapa.Font = New System.Drawing.Font("Arial Narrow", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.BotonCentrarMapa.Location = New System.Drawing.Point(163, 39)
+        Me.BotonCentrarMapa.Location = New System.Drawing.Point(191, 60)
         Me.BotonCentrarMapa.Name = "BotonCentrarMapa"
         Me.BotonCentrarMapa.Size = New System.Drawing.Size(166, 22)
         Me.BotonCentrarMapa.TabIndex = 27
@@ -637,7 +638,7 @@ Partial Class FormMapa
         Me.PanelInfo.Controls.Add(Me.GroupBox2)
         Me.PanelInfo.Location = New System.Drawing.Point(0, 0)
         Me.PanelInfo.Name = "PanelInfo"
-        Me.PanelInfo.Size = New System.Drawing.Size(0, 0)
+        Me.PanelInfo.Size = New System.Drawing.Size(373, 448)
         Me.PanelInfo.TabIndex = 68
         '
         'TextBox3
@@ -654,6 +655,11 @@ Partial Class FormMapa
         '
         'PanelBuscador
         '
+        Me.PanelBuscador.Controls.Add(Me.Label3)
+        Me.PanelBuscador.Controls.Add(Me.ComboBusqueda3)
+        Me.PanelBuscador.Controls.Add(Me.ComboBusqueda4)
+        Me.PanelBuscador.Controls.Add(Me.Label12)
+        Me.PanelBuscador.Controls.Add(Me.ComboBusqueda2)
         Me.PanelBuscador.Controls.Add(Me.ButtonBusqueda)
         Me.PanelBuscador.Controls.Add(Me.UpDownBusqueda)
         Me.PanelBuscador.Controls.Add(Me.TextoBusqueda)
@@ -664,7 +670,7 @@ Partial Class FormMapa
         Me.PanelBuscador.Controls.Add(Me.Label11)
         Me.PanelBuscador.Location = New System.Drawing.Point(0, 0)
         Me.PanelBuscador.Name = "PanelBuscador"
-        Me.PanelBuscador.Size = New System.Drawing.Size(0, 0)
+        Me.PanelBuscador.Size = New System.Drawing.Size(373, 448)
         Me.PanelBuscador.TabIndex = 71
         '
         'TextBox2
@@ -684,7 +690,7 @@ Partial Class FormMapa
         Me.PanelRutas.Controls.Add(Me.ListaRutasPatrimonio)
         Me.PanelRutas.Location = New System.Drawing.Point(0, 0)
         Me.PanelRutas.Name = "PanelRutas"
-        Me.PanelRutas.Size = New System.Drawing.Size(0, 0)
+        Me.PanelRutas.Size = New System.Drawing.Size(373, 448)
         Me.PanelRutas.TabIndex = 72
         '
         'TextBox1
@@ -712,7 +718,7 @@ Partial Class FormMapa
         '
         Me.BotonSalir.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.BotonSalir.ForeColor = System.Drawing.Color.Khaki
-        Me.BotonSalir.Location = New System.Drawing.Point(258, 12)
+        Me.BotonSalir.Location = New System.Drawing.Point(258, 528)
         Me.BotonSalir.Name = "BotonSalir"
         Me.BotonSalir.Size = New System.Drawing.Size(56, 24)
         Me.BotonSalir.TabIndex = 72
@@ -723,7 +729,7 @@ Partial Class FormMapa
         Me.TextoAyuda.Location = New System.Drawing.Point(14, 49)
         Me.TextoAyuda.Name = "TextoAyuda"
         Me.TextoAyuda.ReadOnly = True
-        Me.TextoAyuda.Size = New System.Drawing.Size(550, 396)
+        Me.TextoAyuda.Size = New System.Drawing.Size(345, 396)
         Me.TextoAyuda.TabIndex = 69
         Me.TextoAyuda.Text = resources.GetString("TextoAyuda.Text")
         '
@@ -732,7 +738,7 @@ Partial Class FormMapa
         Me.PanelAyuda.Controls.Add(Me.TextoAyuda)
         Me.PanelAyuda.Location = New System.Drawing.Point(0, 0)
         Me.PanelAyuda.Name = "PanelAyuda"
-        Me.PanelAyuda.Size = New System.Drawing.Size(0, 0)
+        Me.PanelAyuda.Size = New System.Drawing.Size(373, 448)
         Me.PanelAyuda.TabIndex = 76
         '
         'PanelLeyenda
@@ -740,7 +746,7 @@ Partial Class FormMapa
         Me.PanelLeyenda.Controls.Add(Me.PanelPictureLeyenda)
         Me.PanelLeyenda.Location = New System.Drawing.Point(0, 0)
         Me.PanelLeyenda.Name = "PanelLeyenda"
-        Me.PanelLeyenda.Size = New System.Drawing.Size(0, 0)
+        Me.PanelLeyenda.Size = New System.Drawing.Size(373, 448)
         Me.PanelLeyenda.TabIndex = 77
         '
         'RBArqReligiosa
@@ -787,7 +793,8 @@ Partial Class FormMapa
         '
         Me.PanelPatrimonio.Controls.Add(Me.TextBox1)
         Me.PanelPatrimonio.Controls.Add(Me.AyudaPatrimonio)
-        Me.PanelPatrimonio.Controls.Add(Me.GBRecursos)
+        Me.PanelPatrimonio.Controls.Add(Me.BotonPagina)
+        Me.PanelPatrimonio.Controls.Add(Me.BotonCentrarMapa)
         Me.PanelPatrimonio.Controls.Add(Me.RBTodos)
         Me.PanelPatrimonio.Controls.Add(Me.GroupBox4)
         Me.PanelPatrimonio.Controls.Add(Me.RBInfraestructuras)
@@ -795,7 +802,7 @@ Partial Class FormMapa
         Me.PanelPatrimonio.Controls.Add(Me.RBArqReligiosa)
         Me.PanelPatrimonio.Location = New System.Drawing.Point(0, 0)
         Me.PanelPatrimonio.Name = "PanelPatrimonio"
-        Me.PanelPatrimonio.Size = New System.Drawing.Size(0, 0)
+        Me.PanelPatrimonio.Size = New System.Drawing.Size(373, 448)
         Me.PanelPatrimonio.TabIndex = 78
         '
         'GBRecursos
@@ -809,7 +816,7 @@ Partial Class FormMapa
         Me.GBRecursos.Controls.Add(Me.BotonPatrimonio)
         Me.GBRecursos.Font = New System.Drawing.Font("Impact", 12.0!)
         Me.GBRecursos.ForeColor = System.Drawing.Color.RoyalBlue
-        Me.GBRecursos.Location = New System.Drawing.Point(1, 387)
+        Me.GBRecursos.Location = New System.Drawing.Point(1, 450)
         Me.GBRecursos.Name = "GBRecursos"
         Me.GBRecursos.Size = New System.Drawing.Size(364, 73)
         Me.GBRecursos.TabIndex = 74
@@ -905,8 +912,13 @@ Partial Class FormMapa
         Me.BarraBotones.AutoSize = False
         Me.BarraBotones.BackColor = System.Drawing.Color.Navy
         Me.BarraBotones.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.BarraBotones.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbInfo, Me.tbPan, Me.ToolBarButton1, Me.tbZoom, Me.tbZoomMenos, Me.tbExtensionCompleta, Me.ToolBarButton2, Me.tbLongitud, Me.tbArea, Me.ToolBarButton3, Me.tbGuardar, Me.tbImprimir})
         Me.BarraBotones.ButtonSize = New System.Drawing.Size(24, 23)
-        Me.BarraBotones.Size = New System.Drawing.Size(1004, 27)
+        Me.BarraBotones.Dock = System.Windows.Forms.DockStyle.None
+        Me.BarraBotones.ImageList = Me.ImageListBotones
+        Me.BarraBotones.Location = New System.Drawing.Point(373, 0)
+        Me.BarraBotones.ShowToolTips = True
+        Me.BarraBotones.Size = New System.Drawing.Size(631, 27)
         Me.BarraBotones.TabIndex = 40
         '
         'TextArea
@@ -938,9 +950,9 @@ Partial Class FormMapa
         Me.Panelmedida.Controls.Add(Me.TextLongitud)
         Me.Panelmedida.Controls.Add(Me.TextArea)
         Me.Panelmedida.Controls.Add(Me.TextCoord)
-        Me.Panelmedida.Location = New System.Drawing.Point(0, 0)
+        Me.Panelmedida.Location = New System.Drawing.Point(376, 466)
         Me.Panelmedida.Name = "Panelmedida"
-        Me.Panelmedida.Size = New System.Drawing.Size(0, 0)
+        Me.Panelmedida.Size = New System.Drawing.Size(250, 113)
         Me.Panelmedida.TabIndex = 69
         '
         'ToolTipBotones
@@ -960,12 +972,14 @@ Partial Class FormMapa
         'ToolBarButton1
         '
         Me.ToolBarButton1.ImageIndex = 1
+        Me.ToolBarButton1.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        Me.ToolBarButton2.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
+        Me.ToolBarButton3.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
         '
         'PanelMapa
         '
         Me.PanelMapa.Controls.Add(Me.AxMap2)
         Me.PanelMapa.Controls.Add(Me.AxMap1)
-        Me.PanelMapa.Controls.Add(Me.PBCerrarmedida)
         Me.PanelMapa.Font = New System.Drawing.Font("Arial Narrow", 9.0!, System.Drawing.FontStyle.Bold)
         Me.PanelMapa.Location = New System.Drawing.Point(373, 29)
         Me.PanelMapa.Name = "PanelMapa"
@@ -1047,6 +1061,7 @@ Partial Class FormMapa
         Me.Controls.Add(Me.PanelMapa)
         Me.Controls.Add(Me.PanelAyuda)
         Me.Controls.Add(Me.BotonSalir)
+        Me.Controls.Add(Me.GBRecursos)
         Me.Controls.Add(Me.PanelBuscador)
         Me.Controls.Add(Me.PanelRutas)
         Me.Controls.Add(Me.PanelPatrimonio)

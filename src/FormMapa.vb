@@ -1183,7 +1183,7 @@ Public Class FormMapa
             AxMap1.CenterAt(puntoUltimo.X, puntoUltimo.Y)
         End If
         documento = Application.StartupPath & _
-            "\..\Documentos\" & _
+            "\..\Documentos\".Replace("\", IO.Path.DirectorySeparatorChar) & _
             rsElemento.Fields.Item("ID").ValueAsString & " " & _
             rsElemento.Fields.Item("TIPO").ValueAsString
         PicturePatrimonio.Image = Image.FromFile(documento & ".jpg")

@@ -51,6 +51,7 @@ Partial Class frmPortada
         '
         'TimerMapa
         '
+        Me.TimerMapa.Enabled = True
         Me.TimerMapa.Interval = 50
         '
         'frmPortada
