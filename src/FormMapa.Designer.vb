@@ -838,7 +838,6 @@ Partial Class FormMapa
         'BotonLeyenda
         '
         Me.BotonLeyenda.Appearance = System.Windows.Forms.Appearance.Button
-        Me.BotonLeyenda.Checked = True
         Me.BotonLeyenda.Font = New System.Drawing.Font("Arial Narrow", 10.0!, System.Drawing.FontStyle.Bold)
         Me.BotonLeyenda.ForeColor = System.Drawing.Color.Khaki
         Me.BotonLeyenda.Location = New System.Drawing.Point(278, 47)
