@@ -1,0 +1,94 @@
+Imports System.Reflection
+Imports AxMapObjectsLT2
+
+' What a user does: starts the program, clicks, drags and answers its dialogs.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Usuario
+
+    ''' <summary>Starts the program as Sub Main does and shows its window.</summary>
+    Function Arrancar() As FormMapa
+        Dim f As New FormMapa
+        f.Show()
+        Esperar(100)
+        Return f
+    End Function
+
+    ''' <summary>Closes every window the test left open.</summary>
+    Sub Cerrar()
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            f.Dispose()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Sub Esperar(ms As Integer)
+        Dim fin As Date = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop While Now < fin
+    End Sub
+
+    ''' <summary>Pixel of the map control where a map point is drawn.</summary>
+    Function Pixel(mapa As AxMap, x As Double, y As Double) As Drawing.Point
+        Dim e As MapObjectsLT2.Rectangle = mapa.Extent
+        Return New Drawing.Point(CInt((x - e.Left) / e.Width * mapa.ClientSize.Width), CInt((e.Top - y) / e.Height * mapa.ClientSize.Height))
+    End Function
+
+    ''' <summary>The mouse on a control, as the window system hands it on: "Down", "Move" or "Up".</summary>
+    Sub Raton(c As Control, que As String, p As Drawing.Point, Optional boton As MouseButtons = MouseButtons.Left, Optional clicks As Integer = 1)
+        c.GetType().GetMethod("OnMouse" & que, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(boton, clicks, p.X, p.Y, 0)})
+    End Sub
+
+    Sub Click(c As Control, p As Drawing.Point)
+        Raton(c, "Down", p)
+        Raton(c, "Up", p)
+    End Sub
+
+    ''' <summary>Steps run one by one from a timer while the program is busy in a modal loop.</summary>
+    Function Guion(ParamArray pasos() As Action) As Timer
+        Dim t As New Timer With {.Interval = 30}
+        Dim i As Integer = 0
+        AddHandler t.Tick, Sub()
+                               If i < pasos.Length Then pasos(i)() : i += 1 Else t.Stop()
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Answers every message box with respuesta and keeps their texts.</summary>
+    Function Responder(respuesta As DialogResult) As List(Of String)
+        Dim textos As New List(Of String)
+        Dim t As New Timer With {.Interval = 30}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In New ArrayList(Application.OpenForms)
+                                   If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                                       textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                       f.DialogResult = respuesta
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return textos
+    End Function
+
+    ''' <summary>Fills a control of the open dialog titled titulo and presses its button.</summary>
+    Sub Dialogo(titulo As String, boton As String, Optional nombreArchivo As String = Nothing)
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            If f.Text = titulo Then
+                For Each c As Control In f.Controls
+                    If nombreArchivo IsNot Nothing AndAlso TypeOf c Is ComboBox AndAlso c.Text = "" Then c.Text = nombreArchivo
+                Next
+                For Each c As Control In f.Controls
+                    If TypeOf c Is Button AndAlso c.Text = boton Then CType(c, Button).PerformClick()
+                Next
+            End If
+        Next
+    End Sub
+
+    Function Privado(f As FormMapa, nombre As String) As Object
+        Return GetType(FormMapa).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+End Module
