@@ -46,6 +46,12 @@ Module Usuario
         Raton(c, "Up", p)
     End Sub
 
+    ''' <summary>A click on a toolbar button, as the window system hands it on.</summary>
+    Sub Boton(barra As ToolBar, indice As Integer)
+        Dim r As Drawing.Rectangle = barra.Buttons(indice).Rectangle
+        Click(barra, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+    End Sub
+
     ''' <summary>Steps run one by one from a timer while the program is busy in a modal loop.</summary>
     Function Guion(ParamArray pasos() As Action) As Timer
         Dim t As New Timer With {.Interval = 30}
