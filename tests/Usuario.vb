@@ -46,6 +46,13 @@ Module Usuario
         Raton(c, "Up", p)
     End Sub
 
+    ''' <summary>A left click handed on as the window system's messages, which raise Click.</summary>
+    Sub Pulsar(c As Control)
+        For Each m In {&H201, &H202}
+            c.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {Message.Create(c.Handle, m, New IntPtr(1), New IntPtr(&H50005))})
+        Next
+    End Sub
+
     ''' <summary>A click on a toolbar button, as the window system hands it on.</summary>
     Sub Boton(barra As ToolBar, indice As Integer)
         Dim r As Drawing.Rectangle = barra.Buttons(indice).Rectangle
@@ -79,12 +86,17 @@ Module Usuario
         Return textos
     End Function
 
-    ''' <summary>Fills a control of the open dialog titled titulo and presses its button.</summary>
-    Sub Dialogo(titulo As String, boton As String, Optional nombreArchivo As String = Nothing)
+    ''' <summary>Fills the file name box of the open dialog titled titulo, picks its file type (1 = first) and presses its button.</summary>
+    Sub Dialogo(titulo As String, boton As String, Optional nombreArchivo As String = Nothing, Optional tipo As Integer = 0)
         For Each f As Form In New ArrayList(Application.OpenForms)
             If f.Text = titulo Then
                 For Each c As Control In f.Controls
-                    If nombreArchivo IsNot Nothing AndAlso TypeOf c Is ComboBox AndAlso c.Text = "" Then c.Text = nombreArchivo
+                    If c.GetType() IsNot GetType(ComboBox) Then Continue For
+                    If CType(c, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList Then
+                        If nombreArchivo IsNot Nothing Then c.Text = nombreArchivo
+                    ElseIf tipo > 0 Then
+                        CType(c, ComboBox).SelectedIndex = tipo - 1
+                    End If
                 Next
                 For Each c As Control In f.Controls
                     If TypeOf c Is Button AndAlso c.Text = boton Then CType(c, Button).PerformClick()
