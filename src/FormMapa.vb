@@ -1346,6 +1346,7 @@ Public Class FormMapa
         rsConjunto = Nothing
         ListaBusqueda.SelectedItem = Nothing
         ComboBusqueda4.Items.Clear()
+        ComboBusqueda4.Text = ""
         Dim rsCapa As Recordset
         Select Case CType(sender, ComboBox).SelectedItem
             Case "Poblaciones"

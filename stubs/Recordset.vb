@@ -139,7 +139,7 @@ Namespace MapObjectsLT2
                 If Not m.Success Then Throw New ArgumentException("Bad expression: " & expression)
                 Dim c = table.Column(m.Groups(1).Value), literal = m.Groups(3).Value
                 Dim text As Func(Of Integer, String) = Function(r) If(c < 0, "", table.Rows(r)(c))
-                If literal.StartsWith("'") AndAlso literal.EndsWith("'") AndAlso literal.Length > 1 Then
+                If Regex.IsMatch(literal, "^'(?:[^']|'')*'$") Then
                     Dim s = literal.Substring(1, literal.Length - 2).Replace("''", "'")
                     If m.Groups(2).Value = "=" Then
                         tests.Add(Function(r) text(r) = s)
