@@ -16,6 +16,10 @@ Module Usuario
 
     ''' <summary>Closes every window the test left open.</summary>
     Sub Cerrar()
+        For Each t As Timer In relojes
+            t.Dispose()
+        Next
+        relojes.Clear()
         For Each f As Form In New ArrayList(Application.OpenForms)
             f.Dispose()
         Next
@@ -41,6 +45,11 @@ Module Usuario
         c.GetType().GetMethod("OnMouse" & que, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(boton, clicks, p.X, p.Y, 0)})
     End Sub
 
+    ''' <summary>A key typed in a control, as the window system hands it on.</summary>
+    Sub Tecla(c As Control, k As Char)
+        c.GetType().GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
+    End Sub
+
     Sub Click(c As Control, p As Drawing.Point)
         Raton(c, "Down", p)
         Raton(c, "Up", p)
@@ -52,9 +61,13 @@ Module Usuario
         Click(barra, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
     End Sub
 
+    ''' <summary>The timers of Guion and Responder, stopped by Cerrar so that none acts in a later test.</summary>
+    Private ReadOnly relojes As New List(Of Timer)
+
     ''' <summary>Steps run one by one from a timer while the program is busy in a modal loop.</summary>
     Function Guion(ParamArray pasos() As Action) As Timer
         Dim t As New Timer With {.Interval = 30}
+        relojes.Add(t)
         Dim i As Integer = 0
         AddHandler t.Tick, Sub()
                                If i < pasos.Length Then pasos(i)() : i += 1 Else t.Stop()
@@ -67,6 +80,7 @@ Module Usuario
     Function Responder(respuesta As DialogResult) As List(Of String)
         Dim textos As New List(Of String)
         Dim t As New Timer With {.Interval = 30}
+        relojes.Add(t)
         AddHandler t.Tick, Sub()
                                For Each f As Form In New ArrayList(Application.OpenForms)
                                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
