@@ -1208,7 +1208,12 @@ Public Class FormMapa
             On Error Resume Next
             hplantilla.CloseMainWindow()
             hplantilla.Kill()
-            hplantilla = Process.Start(documento & ".htm")
+            ' Mono does not hand a document to the desktop's opener by itself: on Unix, xdg-open is named.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                hplantilla = Process.Start("xdg-open", """" & documento & ".htm""")
+            Else
+                hplantilla = Process.Start(documento & ".htm")
+            End If
             On Error GoTo 0
             ponPuntero()
         Else
@@ -1582,6 +1587,6 @@ sal:
     ''' </summary>
     Private Sub Botones_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles BotonInfo.MouseLeave, BotonBuscador.MouseLeave, BotonAyuda.MouseLeave, BotonPatrimonio.MouseLeave, BotonLeyenda.MouseLeave, BotonRutas.MouseLeave, BotonSalir.MouseLeave
         CType(sender, Control).ForeColor = Color.Khaki
-        CType(sender, Control).BackColor = Color.Transparent
+        CType(sender, Control).BackColor = If(sender Is BotonSalir, Color.FromArgb(192, 0, 0), Color.Transparent)
     End Sub
 End Class
