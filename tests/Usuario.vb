@@ -55,6 +55,13 @@ Module Usuario
         Raton(c, "Up", p)
     End Sub
 
+    ''' <summary>A left click in the middle of a control, as the button-down and button-up messages of the window system.</summary>
+    Sub Pulsar(c As Control)
+        For Each m As Integer In {&H201, &H202}
+            c.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {Message.Create(c.Handle, m, New IntPtr(1), New IntPtr(c.Height \ 2 << 16 Or c.Width \ 2))})
+        Next
+    End Sub
+
     ''' <summary>A click on a toolbar button, as the window system hands it on.</summary>
     Sub Boton(barra As ToolBar, indice As Integer)
         Dim r As Drawing.Rectangle = barra.Buttons(indice).Rectangle
@@ -76,8 +83,8 @@ Module Usuario
         Return t
     End Function
 
-    ''' <summary>Answers every message box with respuesta and keeps their texts.</summary>
-    Function Responder(respuesta As DialogResult) As List(Of String)
+    ''' <summary>Answers the message boxes with respuestas in turn (the last one for the rest) and keeps their texts.</summary>
+    Function Responder(ParamArray respuestas() As DialogResult) As List(Of String)
         Dim textos As New List(Of String)
         Dim t As New Timer With {.Interval = 30}
         relojes.Add(t)
@@ -85,7 +92,7 @@ Module Usuario
                                For Each f As Form In New ArrayList(Application.OpenForms)
                                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                                        textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                       f.DialogResult = respuesta
+                                       f.DialogResult = respuestas(Math.Min(textos.Count, respuestas.Length) - 1)
                                    End If
                                Next
                            End Sub
