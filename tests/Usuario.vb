@@ -16,6 +16,10 @@ Module Usuario
 
     ''' <summary>Closes every window the test left open.</summary>
     Sub Cerrar()
+        For Each t As Timer In relojes
+            t.Dispose()
+        Next
+        relojes.Clear()
         For Each f As Form In New ArrayList(Application.OpenForms)
             f.Dispose()
         Next
@@ -41,15 +45,20 @@ Module Usuario
         c.GetType().GetMethod("OnMouse" & que, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(boton, clicks, p.X, p.Y, 0)})
     End Sub
 
+    ''' <summary>A key typed in a control, as the window system hands it on.</summary>
+    Sub Tecla(c As Control, k As Char)
+        c.GetType().GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(k)})
+    End Sub
+
     Sub Click(c As Control, p As Drawing.Point)
         Raton(c, "Down", p)
         Raton(c, "Up", p)
     End Sub
 
-    ''' <summary>A left click handed on as the window system's messages, which raise Click.</summary>
+    ''' <summary>A left click in the middle of a control, as the button-down and button-up messages of the window system.</summary>
     Sub Pulsar(c As Control)
-        For Each m In {&H201, &H202}
-            c.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {Message.Create(c.Handle, m, New IntPtr(1), New IntPtr(&H50005))})
+        For Each m As Integer In {&H201, &H202}
+            c.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {Message.Create(c.Handle, m, New IntPtr(1), New IntPtr(c.Height \ 2 << 16 Or c.Width \ 2))})
         Next
     End Sub
 
@@ -59,9 +68,13 @@ Module Usuario
         Click(barra, New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
     End Sub
 
+    ''' <summary>The timers of Guion and Responder, stopped by Cerrar so that none acts in a later test.</summary>
+    Private ReadOnly relojes As New List(Of Timer)
+
     ''' <summary>Steps run one by one from a timer while the program is busy in a modal loop.</summary>
     Function Guion(ParamArray pasos() As Action) As Timer
         Dim t As New Timer With {.Interval = 30}
+        relojes.Add(t)
         Dim i As Integer = 0
         AddHandler t.Tick, Sub()
                                If i < pasos.Length Then pasos(i)() : i += 1 Else t.Stop()
@@ -70,15 +83,16 @@ Module Usuario
         Return t
     End Function
 
-    ''' <summary>Answers every message box with respuesta and keeps their texts.</summary>
-    Function Responder(respuesta As DialogResult) As List(Of String)
+    ''' <summary>Answers the message boxes with respuestas in turn (the last one for the rest) and keeps their texts.</summary>
+    Function Responder(ParamArray respuestas() As DialogResult) As List(Of String)
         Dim textos As New List(Of String)
         Dim t As New Timer With {.Interval = 30}
+        relojes.Add(t)
         AddHandler t.Tick, Sub()
                                For Each f As Form In New ArrayList(Application.OpenForms)
                                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                                        textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                       f.DialogResult = respuesta
+                                       f.DialogResult = respuestas(Math.Min(textos.Count, respuestas.Length) - 1)
                                    End If
                                Next
                            End Sub
