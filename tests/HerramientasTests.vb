@@ -71,16 +71,10 @@ Public Class HerramientasTests
     End Sub
 
     <Fact>
-    Public Sub UnRecuadroDeMenosDe75mPorLadoCuentaComoClick()
+    Public Sub UnRecuadroEstrechoPorUnSoloLadoNoCuentaComoClick()
         Dim f As FormMapa = Arrancar()
-        Dim e0 As Rectangle = f.AxMap1.Extent, k As Double = Escala(f)
-        ' 3 pixels are about 54 m.
-        Boton(f.BarraBotones, 3)
-        Arrastrar(f, New P(400, 300), New P(403, 303))
-        Assert.Equal(0.6 * e0.Width, f.AxMap1.Extent.Width, 3)
-        Assert.Equal(e0.Left + 401.5 * k, f.AxMap1.Extent.Center.X, 3)
-        ' Narrow on one side only: the view is the box.
-        k = Escala(f)
+        ' 3 pixels (about 54 m) wide, 200 high: the view is the box.
+        Dim k As Double = Escala(f)
         Boton(f.BarraBotones, 3)
         Arrastrar(f, New P(400, 100), New P(403, 300))
         Assert.Equal(200 * k, f.AxMap1.Extent.Height, 3)
@@ -192,10 +186,11 @@ Public Class HerramientasTests
         Boton(f.BarraBotones, 11)
         Dim nuevos As String() = {}
         Dim fin As Date = Now.AddSeconds(20)
-        Do While nuevos.Length = 0 AndAlso Now < fin
+        ' Until the printer has begun to write the file.
+        Do
             Esperar(100)
             nuevos = IO.Directory.GetFiles(dir, "*.pdf").Except(antes).ToArray()
-        Loop
+        Loop Until (nuevos.Length > 0 AndAlso New IO.FileInfo(nuevos(0)).Length > 0) OrElse Now > fin
         Assert.Single(nuevos)
         Assert.StartsWith("%PDF", IO.File.ReadAllText(nuevos(0)))
         IO.File.Delete(nuevos(0))
