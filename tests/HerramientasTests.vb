@@ -175,7 +175,7 @@ Public Class HerramientasTests
         IO.Directory.Delete(dir, True)
     End Sub
 
-    ''' <summary>The default printer is CUPS-PDF (see .ci/run), which writes each job into ~/PDF.</summary>
+    ''' <summary>The default printer is CUPS-PDF (see .ci/install), which writes each job into ~/PDF.</summary>
     <Fact>
     Public Sub ImprimirMapaEnLaImpresoraPredeterminada()
         Dim f As FormMapa = Arrancar()
