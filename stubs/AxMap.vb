@@ -466,7 +466,6 @@ Namespace AxMapObjectsLT2
             Set(value As MousePointerConstants)
                 pointer = value
                 Select Case value
-                    Case MousePointerConstants.moArrow : Cursor = Cursors.Arrow
                     Case MousePointerConstants.moCross, MousePointerConstants.moPencil : Cursor = Cursors.Cross
                     Case MousePointerConstants.moIdentify : Cursor = Cursors.Help
                     Case MousePointerConstants.moPan : Cursor = Cursors.Hand

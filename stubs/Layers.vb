@@ -221,13 +221,11 @@ Namespace MapObjectsLT2
             Select Case Types(c)
                 Case "N"c : Return If(Decimals(c) = 0, FieldTypeConstants.moLong, FieldTypeConstants.moDouble)
                 Case "F"c : Return FieldTypeConstants.moDouble
-                Case "L"c : Return FieldTypeConstants.moBoolean
-                Case "D"c : Return FieldTypeConstants.moDate
             End Select
             Return FieldTypeConstants.moString
         End Function
 
-        ''' <summary>Typed value of field c of record r; Nothing for a blank number, logical or date.</summary>
+        ''' <summary>Typed value of field c of record r; Nothing for a blank number.</summary>
         Friend Function Value(r As Integer, c As Integer) As Object
             Dim t = Rows(r)(c)
             Select Case FieldType(c)
@@ -236,13 +234,6 @@ Namespace MapObjectsLT2
                     If Not Double.TryParse(t, NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return Nothing
                     If FieldType(c) = FieldTypeConstants.moLong AndAlso Math.Abs(d) <= Integer.MaxValue Then Return CInt(d)
                     Return d
-                Case FieldTypeConstants.moBoolean
-                    If t = "" OrElse t = "?" Then Return Nothing
-                    Return "TtYy".Contains(t)
-                Case FieldTypeConstants.moDate
-                    Dim d As Date
-                    If Date.TryParseExact(t, "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
-                    Return Nothing
             End Select
             Return t
         End Function

@@ -12,8 +12,6 @@ Namespace MapObjectsLT2
         moString
         moDouble
         moLong
-        moBoolean
-        moDate
         moPoint
         moLine
         moPolygon
@@ -21,7 +19,6 @@ Namespace MapObjectsLT2
 
     Public Enum MousePointerConstants
         moDefault
-        moArrow
         moCross
         moIdentify
         moPan
