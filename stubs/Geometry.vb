@@ -15,8 +15,9 @@ Namespace MapObjectsLT2
         Inherits Point
     End Class
 
-    Public Class Points
-        Friend ReadOnly List As New List(Of Point)
+    ''' <summary>The vertices of a part (Points) or the parts of a shape (Parts).</summary>
+    Public Class ShapeList(Of T)
+        Friend ReadOnly List As New List(Of T)
 
         Public ReadOnly Property Count As Integer
             Get
@@ -24,27 +25,19 @@ Namespace MapObjectsLT2
             End Get
         End Property
 
-        Public ReadOnly Property Item(i As Integer) As Point
+        Public ReadOnly Property Item(i As Integer) As T
             Get
                 Return List(i)
             End Get
         End Property
     End Class
 
+    Public Class Points
+        Inherits ShapeList(Of Point)
+    End Class
+
     Public Class Parts
-        Friend ReadOnly List As New List(Of Points)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property Item(i As Integer) As Points
-            Get
-                Return List(i)
-            End Get
-        End Property
+        Inherits ShapeList(Of Points)
     End Class
 
     Public Class Line
