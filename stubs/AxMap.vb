@@ -168,9 +168,8 @@ Namespace AxMapObjectsLT2
             ElseIf TypeOf s Is Rectangle Then
                 Dim x0 = CSng((s.Left - l) / k), x1 = CSng((s.Right - l) / k), y0 = CSng((t - s.Top) / k), y1 = CSng((t - s.Bottom) / k)
                 result.Add({New PointF(x0, y0), New PointF(x1, y0), New PointF(x1, y1), New PointF(x0, y1)})
-            ElseIf TypeOf s Is Line OrElse TypeOf s Is Polygon Then
-                Dim parts As Parts = s.Parts
-                For Each pts In parts.List
+            ElseIf TypeOf s Is PartsShape Then
+                For Each pts In CType(s, PartsShape).Parts.List
                     Dim a(pts.Count - 1) As PointF
                     For j = 0 To a.Length - 1
                         Dim p = pts.List(j)

@@ -40,19 +40,13 @@ Namespace MapObjectsLT2
         Inherits ShapeList(Of Points)
     End Class
 
-    Public Class Line
+    ''' <summary>What a Line and a Polygon share: their parts and their extent.</summary>
+    Public MustInherit Class PartsShape
         Friend Sub New(parts As Parts)
             Me.Parts = parts
         End Sub
 
         Public ReadOnly Property Parts As Parts
-
-        ''' <summary>Sum of the lengths of all parts.</summary>
-        Public ReadOnly Property Length As Double
-            Get
-                Return Geo.PathLength(Parts, False)
-            End Get
-        End Property
 
         Public ReadOnly Property Extent As Rectangle
             Get
@@ -61,13 +55,28 @@ Namespace MapObjectsLT2
         End Property
     End Class
 
-    Public Class Polygon
+    Public Class Line
+        Inherits PartsShape
+
         Friend Sub New(parts As Parts)
-            Me.Parts = parts
+            MyBase.New(parts)
         End Sub
 
-        ''' <summary>One Points per ring.</summary>
-        Public ReadOnly Property Parts As Parts
+        ''' <summary>Sum of the lengths of all parts.</summary>
+        Public ReadOnly Property Length As Double
+            Get
+                Return Geo.PathLength(Parts, False)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A polygon: one Points per ring in Parts.</summary>
+    Public Class Polygon
+        Inherits PartsShape
+
+        Friend Sub New(parts As Parts)
+            MyBase.New(parts)
+        End Sub
 
         Public ReadOnly Property Perimeter As Double
             Get
@@ -88,12 +97,6 @@ Namespace MapObjectsLT2
                     total += Math.Abs(s) / 2
                 Next
                 Return total
-            End Get
-        End Property
-
-        Public ReadOnly Property Extent As Rectangle
-            Get
-                Return Geo.BoxRectangle(Geo.Box(Me))
             End Get
         End Property
     End Class
@@ -160,9 +163,8 @@ Namespace MapObjectsLT2
             Dim res As New List(Of List(Of Point))
             If TypeOf shape Is Point Then
                 res.Add(New List(Of Point) From {CType(shape, Point)})
-            ElseIf TypeOf shape Is Line OrElse TypeOf shape Is Polygon Then
-                Dim parts As Parts = If(TypeOf shape Is Line, CType(shape, Line).Parts, CType(shape, Polygon).Parts)
-                For Each pts In parts.List
+            ElseIf TypeOf shape Is PartsShape Then
+                For Each pts In CType(shape, PartsShape).Parts.List
                     Dim l As New List(Of Point)(pts.List)
                     If TypeOf shape Is Polygon AndAlso l.Count > 0 Then l.Add(l(0))
                     res.Add(l)
