@@ -831,6 +831,7 @@ Public Class FormMapa
                     ToolTipMapa.SetToolTip(AxMap1, textoAyuda)
                     AxMap1.Update()
                 Else
+                    ToolTipMapa.Hide(AxMap1)
                     ToolTipMapa.RemoveAll()
                 End If
             End If
@@ -1231,7 +1232,7 @@ Public Class FormMapa
             Ventana = AxMap1.FullExtent
             Ventana.ScaleRectangle(0.2)
             AxMap1.Extent = Ventana
-            ListaElementos_SelectedValueChanged(ListaPatrimonio, e)
+            ListaPatrimonio_SelectedValueChanged(ListaPatrimonio, e)
             puntoUltimo = rsElemento.Fields.Item("Shape").Value
             AxMap1.CenterAt(puntoUltimo.X, puntoUltimo.Y)
             AxMap1.FlashShape(puntoUltimo, 2)

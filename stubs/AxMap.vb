@@ -447,8 +447,10 @@ Namespace AxMapObjectsLT2
                     doc.PrinterSettings.PrintFileName = outputFile
                 End If
                 AddHandler doc.PrintPage, Sub(s, e)
-                                              Dim b = e.MarginBounds, k = Math.Min(b.Width / W, b.Height / H)
-                                              e.Graphics.TranslateTransform(b.Left, b.Top)
+                                              ' In points: Mono's printer Graphics, in its default unit, puts text and pictures further out than lines.
+                                              Dim b = e.MarginBounds, k = Math.Min(b.Width / W, b.Height / H) * 0.72
+                                              e.Graphics.PageUnit = GraphicsUnit.Point
+                                              e.Graphics.TranslateTransform(b.Left * 0.72F, b.Top * 0.72F)
                                               e.Graphics.ScaleTransform(CSng(k), CSng(k))
                                               e.Graphics.SetClip(New RectangleF(0, 0, W, H))
                                               Render(e.Graphics)

@@ -226,8 +226,11 @@ Public Class HerramientasTests
         Assert.InRange(CDbl(xy(1)), 506205 - k, 506205 + k)
         Assert.InRange(CDbl(xy(2)), 4805150 - k, 4805150 + k)
         Assert.Equal("Pazo de Garretec" & vbCrLf & "Arquitectura civil", f.ToolTipMapa.GetToolTip(f.AxMap1))
+        ' Shown as the window system shows it over the active window; it goes as soon as nothing is near.
+        f.ToolTipMapa.Show(f.ToolTipMapa.GetToolTip(f.AxMap1), f.AxMap1)
         Raton(f.AxMap1, "Move", Pixel(f.AxMap1, 506245, 4805150), MouseButtons.None)
         Assert.Equal("", f.ToolTipMapa.GetToolTip(f.AxMap1))
+        Assert.False(CType(GetType(ToolTip).GetField("tooltip_window", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f.ToolTipMapa), Control).Visible)
     End Sub
 
 End Class

@@ -81,6 +81,16 @@ Public Class PatrimonioTests
         Assert.Equal(505700.0, e.Center.X, 0)
         Assert.Equal(4804600.0, e.Center.Y, 0)
         Assert.Equal(2000.0, Math.Min(e.Width, e.Height), 0)
+        ' Under a category, after another panel has cleared the selection on the map.
+        f.RBArqReligiosa.PerformClick()
+        f.ListaPatrimonio.SelectedItem = " R4  Iglesia de Santa Mariña"
+        f.BotonAyuda.PerformClick()
+        f.BotonPatrimonio.PerformClick()
+        f.BotonCentrarMapa.PerformClick()
+        e = f.AxMap1.Extent
+        Assert.Equal(508800.0, e.Center.X, 0)
+        Assert.Equal(4808400.0, e.Center.Y, 0)
+        Assert.Equal(2000.0, Math.Min(e.Width, e.Height), 0)
     End Sub
 
     <Fact>
