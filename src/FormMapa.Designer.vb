@@ -514,7 +514,7 @@ Partial Class FormMapa
         '
         'tbPan
         '
-        Me.tbPan.ImageIndex = 5
+        Me.tbPan.ImageIndex = 0
         Me.tbPan.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.tbPan.ToolTipText = "Desplazar mapa"
         '

@@ -930,10 +930,13 @@ Public Class FormMapa
                 End If
             ElseIf BotonRutas.Checked Then
                 rsConjunto = elementoCercano(puntoUltimo, "", 300)
-                serpienteRuta(rsConjunto)
+                If Not rsConjunto.EOF Then serpienteRuta(rsConjunto)
             ElseIf BotonBuscador.Checked Then
                 Dim rsCercano As Recordset = elementoCercano(puntoUltimo, "", 300)
-                If Not ListaBusqueda.Items.Contains(rsCercano.Fields.Item(rsCercano.TableDesc.FieldName(1)).ValueAsString) Then
+                ' Only a feature listed by the search is selected; any other click drops the selection.
+                If Not rsCercano.EOF AndAlso ListaBusqueda.Items.Contains(rsCercano.Fields.Item("FEATUREID").ValueAsString.PadLeft(4) _
+                        & " " _
+                        & rsCercano.Fields.Item(rsCercano.TableDesc.FieldName(1)).ValueAsString) Then
                     rsElemento = rsCercano
                     ListaBusqueda.SelectedItem = rsElemento.Fields.Item("FEATUREID").ValueAsString.PadLeft(4) _
                         & " " _
@@ -1177,7 +1180,11 @@ Public Class FormMapa
     Private Sub fotoElemento()
         ' ponemos la foto del lugar elemento
         On Error Resume Next
+        ' The photos shown before are released, so their files are not left open.
+        If Not PicturePatrimonio.Image Is Nothing Then PicturePatrimonio.Image.Dispose()
+        If Not PictureRutas.Image Is Nothing Then PictureRutas.Image.Dispose()
         PicturePatrimonio.Image = Nothing
+        PictureRutas.Image = Nothing
 
         puntoUltimo = rsElemento.Fields.Item("Shape").Value
         If Not AxMap1.Extent.IsPointIn(puntoUltimo) Then

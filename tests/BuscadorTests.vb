@@ -119,6 +119,10 @@ Public Class BuscadorTests
         ' A click 70 m from Ermita de Lamas.
         Click(f.AxMap1, Pixel(f.AxMap1, 500950, 4808550))
         Assert.Equal("  17 Ermita de Lamas", f.ListaBusqueda.SelectedItem)
+        ' A click on a site that the search did not find drops the selection.
+        Click(f.AxMap1, Pixel(f.AxMap1, 502200, 4806950))
+        Assert.Null(f.ListaBusqueda.SelectedItem)
+        Assert.True(CType(Privado(f, "rsElemento"), Recordset).EOF)
         ' Zoom in on it (toolbar Zoom and a click), leaving Ermita del Monte Castro out of view, then pick that one.
         Boton(f.BarraBotones, 3)
         Dim p As Drawing.Point = Pixel(f.AxMap1, 500900, 4808600)

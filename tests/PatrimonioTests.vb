@@ -143,6 +143,9 @@ Public Class PatrimonioTests
         Assert.Equal("  4  Lavadero de Outeiro", Lista(f.ListaRutasPatrimonio))
         Assert.Equal({"  4  Lavadero de Outeiro" & vbCrLf & vbCrLf & "¿Quieres continuar?"}, textos)
         Assert.Equal("Ruta de los montes", f.LabelRuta.Text)
+        ' A click far from every route leaves the stage as it is.
+        Click(f.AxMap1, Pixel(f.AxMap1, 501000, 4802000))
+        Assert.Equal("Ruta de los montes", f.LabelRuta.Text)
     End Sub
 
     <Fact>
