@@ -37,7 +37,7 @@ Public Class FormMapa
         Application.Run(New FormMapa)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMapa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The cover form is shown without blocking, over the main form.
         Presentacion.Show()
 
@@ -425,8 +425,8 @@ Public Class FormMapa
                 .Symbol(19).Color = System.Convert.ToUInt32(33023)
             End With
 
-            Dim lpUSo As New LabelPlacerClass
-            With lpUSo
+            Dim lpUsoSuelo As New LabelPlacerClass
+            With lpUsoSuelo
                 .BackgroundRenderer = VMRUsoSuelo
                 .DrawBackground = False
                 .Field = "CODIGO"
@@ -437,7 +437,7 @@ Public Class FormMapa
                 .DefaultSymbol.Color = System.Convert.ToUInt32(16777215)
             End With
 
-            capaUsoSuelo.Renderer = lpUSo
+            capaUsoSuelo.Renderer = lpUsoSuelo
             capaUsoSuelo.Visible = False
             AxMap1.Layers.Add(capaUsoSuelo)
         End If
@@ -1287,15 +1287,15 @@ Public Class FormMapa
                 ' behind the message box, then draws the normal overlays instead of the point.
                 puntoRuta = Nothing
                 While Not rsElemento.EOF
-                    Dim descircion As String
-                    descircion = CStr(rsElemento.Fields.Item(lpLugares.Field).ValueAsString.PadLeft(3)) & "  "
-                    descircion = descircion & CStr(rsElemento.Fields.Item("NOMBRE").ValueAsString)
+                    Dim descripcion As String
+                    descripcion = CStr(rsElemento.Fields.Item(lpLugares.Field).ValueAsString.PadLeft(3)) & "  "
+                    descripcion = descripcion & CStr(rsElemento.Fields.Item("NOMBRE").ValueAsString)
                     ' A site seen from several vertices is listed and announced only once.
-                    If Not ListaRutasPatrimonio.Items.Contains(descircion) Then
-                        ListaRutasPatrimonio.Items.Insert(ListaRutasPatrimonio.Items.Count, descircion)
+                    If Not ListaRutasPatrimonio.Items.Contains(descripcion) Then
+                        ListaRutasPatrimonio.Items.Insert(ListaRutasPatrimonio.Items.Count, descripcion)
                         ListaRutasPatrimonio.SelectedIndex = ListaRutasPatrimonio.Items.Count - 1
                         ' Answering anything but Yes stops the animation where it is.
-                        If MsgBoxResult.Yes <> MsgBox(descircion & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "¿Quieres continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Lugar de interés") Then
+                        If MsgBoxResult.Yes <> MsgBox(descripcion & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "¿Quieres continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Lugar de interés") Then
                             puntoRuta = Nothing
                             Exit Sub
                         End If
@@ -1336,12 +1336,12 @@ Public Class FormMapa
                 capaActiva = capaUsoSuelo
         End Select
         rsCapa = capaActiva.Records
-        Dim cVar As String, valor As String
-        cVar = rsCapa.TableDesc.FieldName(0)
+        Dim campo As String, valor As String
+        campo = rsCapa.TableDesc.FieldName(0)
         ComboBusqueda2.Items.Clear()
         ComboBusqueda2.Items.Add("(cualquiera)")
         While Not rsCapa.EOF
-            valor = rsCapa.Fields.Item(cVar).ValueAsString
+            valor = rsCapa.Fields.Item(campo).ValueAsString
             If Not ComboBusqueda2.Items.Contains(valor) Then ComboBusqueda2.Items.Add(valor)
             rsCapa.MoveNext()
         End While
@@ -1376,10 +1376,10 @@ Public Class FormMapa
                 rsCapa = capaUsoSuelo.Records
             Case Else : GoTo sal
         End Select
-        Dim cVar As String, valor As String
-        cVar = rsCapa.TableDesc.FieldName(1)
+        Dim campo As String, valor As String
+        campo = rsCapa.TableDesc.FieldName(1)
         While Not rsCapa.EOF
-            valor = rsCapa.Fields.Item(cVar).ValueAsString
+            valor = rsCapa.Fields.Item(campo).ValueAsString
             If Not ComboBusqueda4.Items.Contains(valor) Then ComboBusqueda4.Items.Add(valor)
             rsCapa.MoveNext()
         End While
