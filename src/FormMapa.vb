@@ -520,8 +520,7 @@ Public Class FormMapa
     ''' −10.
     ''' </summary>
     Private Sub AxMap2_MouseMoveEvent(ByVal sender As System.Object, ByVal e As AxMapObjectsLT2._DMapEvents_MouseMoveEvent) Handles AxMap2.MouseMoveEvent
-        Dim pMapa As Point = New PointClass
-        pMapa = AxMap2.ToMapPoint(e.x, e.y)
+        Dim pMapa As Point = AxMap2.ToMapPoint(e.x, e.y)
         If AxMap2.MousePointer = MousePointerConstants.moPanning Then
             rectanguloSituacion.Offset((pMapa.X - inicioArrastre.X), (pMapa.Y - inicioArrastre.Y))
             AxMap2.CtlRefresh()
@@ -619,8 +618,7 @@ Public Class FormMapa
                 End If
             Case 3
             Case 4  'Zoom - 33%
-                Dim extensionAuxiliar As Rectangle = New RectangleClass
-                extensionAuxiliar = AxMap1.Extent
+                Dim extensionAuxiliar As Rectangle = AxMap1.Extent
                 ' Enlarges the extent by a third, so a view 3000 wide becomes 4000 wide.
                 extensionAuxiliar.ScaleRectangle(1.3333333333333333)
                 AxMap1.Extent = extensionAuxiliar
@@ -633,7 +631,7 @@ Public Class FormMapa
                     tbZoom.Pushed = False
                     limpiaMedida()
                     TextLongitud.Clear()
-                    TextLongitud.AppendText("Sucesivos clicks " & Chr(13) & Chr(10) & "marcan un trayecto. " & Chr(13) & Chr(10))
+                    TextLongitud.AppendText("Sucesivos clicks " & vbCrLf & "marcan un trayecto. " & vbCrLf)
                     TextLongitud.AppendText("Doble click finaliza. ")
                     TextArea.SendToBack()
                     Panelmedida.Show()
@@ -647,7 +645,7 @@ Public Class FormMapa
                     tbZoom.Pushed = False
                     limpiaMedida()
                     TextArea.Clear()
-                    TextArea.AppendText("Sucesivos clicks " & Chr(13) & Chr(10) & "marcan un polígono. " & Chr(13) & Chr(10))
+                    TextArea.AppendText("Sucesivos clicks " & vbCrLf & "marcan un polígono. " & vbCrLf)
                     TextArea.AppendText("Doble click finaliza. ")
                     TextLongitud.SendToBack()
                     Panelmedida.Show()
@@ -814,12 +812,11 @@ Public Class FormMapa
     ''' </summary>
     Private Sub AxMap1_MouseMoveEvent(ByVal sender As Object, ByVal e As AxMapObjectsLT2._DMapEvents_MouseMoveEvent) Handles AxMap1.MouseMoveEvent
         If e.button <> 1 Then
-            Dim pMapa As Point = New PointClass
-            pMapa = AxMap1.ToMapPoint(e.x, e.y)
+            Dim pMapa As Point = AxMap1.ToMapPoint(e.x, e.y)
             TextCoord.Text = "   X:  " & CInt(pMapa.X) & "   Y:" & CInt(pMapa.Y)
             TextCoord.Refresh()
             If ToolTipMapa.Active Then
-                Static rsCercano As Recordset = New RecordsetClass
+                Static rsCercano As Recordset
                 Static textoAyuda As String
                 rsCercano = elementoCercano(pMapa, "", distanciaBusqueda)
                 If Not rsCercano.EOF Then
@@ -850,7 +847,6 @@ Public Class FormMapa
             Dim ventana As Rectangle
             Select Case AxMap1.MousePointer
                 Case MousePointerConstants.moZoom
-                    ventana = New RectangleClass
                     ventana = AxMap1.TrackRectangle()
                     AxMap1.Extent = ventana
                     centro = New PointClass
@@ -877,7 +873,6 @@ Public Class FormMapa
                 Case MousePointerConstants.moPencil
                     limpiaMedida()
                     medidaLongitud = AxMap1.TrackLine()
-                    TextLongitud.AppendText("")
                     TextLongitud.AppendText(vbCrLf & "Longitud: " & CInt(medidaLongitud.Length) & " m")
                     ' Redrawing layer 0 triggers AxMap1_AfterLayerDraw, which paints the measured
                     ' shape.
@@ -885,7 +880,6 @@ Public Class FormMapa
                 Case MousePointerConstants.moCross
                     limpiaMedida()
                     medidaArea = AxMap1.TrackPolygon()
-                    TextArea.AppendText("")
                     TextArea.AppendText(vbCrLf & "Perímetro: " & CInt(medidaArea.Perimeter) & " m")
                     ' The area is treated as square metres and divided by 10000 to give hectares,
                     ' so 25000 becomes 2.5 ha.
@@ -955,17 +949,15 @@ Public Class FormMapa
                     ' The shape is kept only long enough to print its measures. It is then reset
                     ' to Nothing so AxMap1_AfterLayerDraw does not draw it.
                     If TypeOf rsElemento.Fields.Item("Shape").Value Is Line Then
-                        medidaLongitud = CType(rsElemento.Fields.Item("Shape").Value, Line)
+                        medidaLongitud = rsElemento.Fields.Item("Shape").Value
                         TextLongitud.Clear()
-                        TextLongitud.AppendText("")
                         TextLongitud.AppendText(vbCrLf & "Longitud: " & CInt(medidaLongitud.Length) & " m")
                         TextArea.SendToBack()
                         Panelmedida.Show()
                         medidaLongitud = Nothing
                     ElseIf TypeOf rsElemento.Fields.Item("Shape").Value Is Polygon Then
-                        medidaArea = CType(rsElemento.Fields.Item("Shape").Value, Polygon)
+                        medidaArea = rsElemento.Fields.Item("Shape").Value
                         TextArea.Clear()
-                        TextArea.AppendText("")
                         TextArea.AppendText(vbCrLf & "Perímetro: " & CInt(medidaArea.Perimeter) & " m")
                         TextArea.AppendText(vbCrLf & "Area: " & CInt(medidaArea.Area) / 10000 & " ha")
                         TextLongitud.SendToBack()
@@ -1050,9 +1042,7 @@ Public Class FormMapa
         While Not rs.EOF
             Dim rectaux As Rectangle = New RectangleClass
             If rs.Fields.Item("Shape").Type = FieldTypeConstants.moPoint Then
-                Dim p As Point = New PointClass
-
-                p = rs.Fields.Item("Shape").Value
+                Dim p As Point = rs.Fields.Item("Shape").Value
                 rectaux.Left = p.X
                 rectaux.Right = p.X
                 rectaux.Top = p.Y
@@ -1082,7 +1072,7 @@ Public Class FormMapa
         If CType(sender, ListBox).Text.Length > 5 Then
             ' capaActiva must be the layer the list was built from, because the id is looked up
             ' there. On Error Resume Next makes a failed lookup leave the map as it is.
-            rsElemento = capaActiva.SearchExpression("FEATUREID = " & CStr(CType(sender, ListBox).Text.Substring(0, 4)))
+            rsElemento = capaActiva.SearchExpression("FEATUREID = " & CType(sender, ListBox).Text.Substring(0, 4))
             Dim ext As Rectangle = New RectangleClass
             ext = extensionRecordset(rsElemento)
             puntoUltimo = ext.Center
@@ -1116,7 +1106,7 @@ Public Class FormMapa
             vmrLugaresInteres.Symbol(1).Size = 10
             vmrLugaresInteres.Symbol(2).Size = 10
 
-            Select Case CStr(CType(sender, System.Windows.Forms.RadioButton).Text)
+            Select Case CType(sender, RadioButton).Text
                 Case "Mostrar todos"
                     ' With all categories shown, labels and list entries use FEATUREID; a single
                     ' category uses ID. Map clicks build the same text from lpLugares.Field, so
@@ -1165,7 +1155,7 @@ Public Class FormMapa
         If CType(sender, ListBox).Text.Length > 5 Then
             Dim sExpresion As String = capaLugaresInteres.Records.TableDesc.FieldName(1) & " = '"
             ' Single quotes in the name are doubled so they survive inside the quoted expression.
-            sExpresion = sExpresion & CStr(CType(sender, ListBox).Text.Substring(5)).Replace("'", "''") & "'"
+            sExpresion = sExpresion & CType(sender, ListBox).Text.Substring(5).Replace("'", "''") & "'"
             rsElemento = capaLugaresInteres.SearchExpression(sExpresion)
             fotoElemento()
         End If
@@ -1235,8 +1225,7 @@ Public Class FormMapa
     ''' </summary>
     Private Sub BotonCentrarMapa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BotonCentrarMapa.Click
         If ListaPatrimonio.Text <> "" Then
-            Dim Ventana As Rectangle = New RectangleClass
-            Ventana = AxMap1.FullExtent
+            Dim Ventana As Rectangle = AxMap1.FullExtent
             Ventana.ScaleRectangle(0.2)
             AxMap1.Extent = Ventana
             ListaPatrimonio_SelectedValueChanged(ListaPatrimonio, e)
@@ -1264,7 +1253,7 @@ Public Class FormMapa
         Dim i As Integer, j As Integer
 
         Dim radio As Double = 400
-        Static rectangulo As Rectangle = New RectangleClass
+        Static rectangulo As Rectangle
 
         rectangulo = extensionRecordset(rs)
         LabelRuta.Text = rs.Fields.Item("RUTA").ValueAsString
@@ -1288,14 +1277,14 @@ Public Class FormMapa
                 puntoRuta = Nothing
                 While Not rsElemento.EOF
                     Dim descripcion As String
-                    descripcion = CStr(rsElemento.Fields.Item(lpLugares.Field).ValueAsString.PadLeft(3)) & "  "
-                    descripcion = descripcion & CStr(rsElemento.Fields.Item("NOMBRE").ValueAsString)
+                    descripcion = rsElemento.Fields.Item(lpLugares.Field).ValueAsString.PadLeft(3) & "  "
+                    descripcion = descripcion & rsElemento.Fields.Item("NOMBRE").ValueAsString
                     ' A site seen from several vertices is listed and announced only once.
                     If Not ListaRutasPatrimonio.Items.Contains(descripcion) Then
                         ListaRutasPatrimonio.Items.Insert(ListaRutasPatrimonio.Items.Count, descripcion)
                         ListaRutasPatrimonio.SelectedIndex = ListaRutasPatrimonio.Items.Count - 1
                         ' Answering anything but Yes stops the animation where it is.
-                        If MsgBoxResult.Yes <> MsgBox(descripcion & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "¿Quieres continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Lugar de interés") Then
+                        If MsgBoxResult.Yes <> MsgBox(descripcion & vbCrLf & vbCrLf & "¿Quieres continuar?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Lugar de interés") Then
                             puntoRuta = Nothing
                             Exit Sub
                         End If
@@ -1454,7 +1443,7 @@ sal:
                 capaConjunto.Records.TableDesc.FieldName(1) _
                 & " LIKE '%" & ComboBusqueda4.Text.Replace("'", "''") & "%'"
             rsElemento = capaConjunto.SearchExpression(cExpresion2)
-            rsConjunto = capaActiva.SearchByDistance(rsElemento, CType(UpDownBusqueda.Value, Double), cExpresion)
+            rsConjunto = capaActiva.SearchByDistance(rsElemento, UpDownBusqueda.Value, cExpresion)
         End If
 
         Dim i As Integer = 0

@@ -66,7 +66,7 @@ Namespace MapObjectsLT2
         End Function
 
         Private Function Search(expression As String, refs As List(Of Object), distance As Double) As Recordset
-            Dim rs As New RecordsetClass With {.Table = table}
+            Dim rs As New Recordset With {.Table = table}
             If table Is Nothing Then Return rs
             Dim matches = Query.Matcher(table, expression)
             Dim refBoxes = refs?.ConvertAll(AddressOf Geo.Box)

@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 
 Namespace MapObjectsLT2
 
-    ''' <summary>Some records of a layer with a cursor; a new RecordsetClass is empty.</summary>
+    ''' <summary>Some records of a layer with a cursor; a new one is empty.</summary>
     Public Class Recordset
         Friend Table As ShapeTable
         Friend ReadOnly Rows As New List(Of Integer)
@@ -57,10 +57,6 @@ Namespace MapObjectsLT2
             Dim c = Column(field)
             Return Rows.ConvertAll(Function(r) If(c < 0, "", Table.Rows(r)(c)))
         End Function
-    End Class
-
-    Public Class RecordsetClass
-        Inherits Recordset
     End Class
 
     Public Class Fields
