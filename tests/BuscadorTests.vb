@@ -1,6 +1,6 @@
 Imports MapObjectsLT2
 
-' Jobs 15 to 20: background layers, Info and the search panel (Buscador), on the shipped data.
+' Background layers, Info and the search panel (Buscador), on the shipped data.
 Public Class BuscadorTests
     Implements IDisposable
 

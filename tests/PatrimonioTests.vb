@@ -1,6 +1,6 @@
 Imports MapObjectsLT2
 
-' Heritage sites, route stages and the main buttons (jobs 21-30). Expected lists from the shipped data.
+' Heritage sites, route stages and the main buttons. Expected lists from the shipped data.
 Public Class PatrimonioTests
     Implements IDisposable
 
