@@ -927,14 +927,15 @@ Public Class FormMapa
                 If Not rsConjunto.EOF Then serpienteRuta(rsConjunto)
             ElseIf BotonBuscador.Checked Then
                 Dim rsCercano As Recordset = elementoCercano(puntoUltimo, "", 300)
-                ' Only a feature listed by the search is selected; any other click drops the selection.
-                If Not rsCercano.EOF AndAlso ListaBusqueda.Items.Contains(rsCercano.Fields.Item("FEATUREID").ValueAsString.PadLeft(4) _
+                ' The nearest feature's entry as busqueda lists it. Only a listed feature is selected; any
+                ' other click drops the selection.
+                Dim entrada As String = ""
+                If Not rsCercano.EOF Then entrada = rsCercano.Fields.Item("FEATUREID").ValueAsString.PadLeft(4) _
                         & " " _
-                        & rsCercano.Fields.Item(rsCercano.TableDesc.FieldName(1)).ValueAsString) Then
+                        & rsCercano.Fields.Item(rsCercano.TableDesc.FieldName(1)).ValueAsString
+                If ListaBusqueda.Items.Contains(entrada) Then
                     rsElemento = rsCercano
-                    ListaBusqueda.SelectedItem = rsElemento.Fields.Item("FEATUREID").ValueAsString.PadLeft(4) _
-                        & " " _
-                        & rsElemento.Fields.Item(rsElemento.TableDesc.FieldName(1)).ValueAsString
+                    ListaBusqueda.SelectedItem = entrada
                 Else
                     limpiaElemento()
                     ListaBusqueda.SelectedItem = Nothing
